@@ -174,13 +174,13 @@ Public Class RptYD6022_Out
   Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
     Dim intGyo As Integer = 2
 
-    ' The bookmark text is read from the current Text of the header and footer labels at the
-    ' moment this detail section formats. Index 2 selects the same header entry used for the
-    ' column titles.
+    ' The sending store and department are read from the group header's labels, the receiving
+    ' store and department from this row's fields (the footer labels still hold the previous
+    ' group's). Index 2 selects the same header entry used for the column titles.
     Me.Detail.AddBookmark("(" & gudt帳票ヘッダー項目Data(intGyo).mstrHeaderNm1 & "：" & lblTenpoCD.Text & ")" & lblTENPONM.Text & _
                    "(" & gudt帳票ヘッダー項目Data(intGyo).mstrHeaderNm3 & "：" & lblBUSYOCD.Text & ")" & lblBUSYONM.Text & _
-                   "(" & gudt帳票ヘッダー項目Data(intGyo).mstrHeaderNm8 & "：" & lblITENPO.Text & ")" & lblNameT.Text & _
-                   "(" & gudt帳票ヘッダー項目Data(intGyo).mstrHeaderNm9 & "：" & lblIBUSYO.Text & ")" & lblNameB.Text)
+                   "(" & gudt帳票ヘッダー項目Data(intGyo).mstrHeaderNm8 & "：" & Me.Fields("TENPO").Value & ")" & Me.Fields("TNAME").Value & _
+                   "(" & gudt帳票ヘッダー項目Data(intGyo).mstrHeaderNm9 & "：" & Me.Fields("BUSYO").Value & ")" & Me.Fields("BNAME").Value)
 
     ' Even counts give White and odd counts give WhiteSmoke. Because i is reset in GrpHKey_Format,
     ' every sending store/department group starts on a white row.
