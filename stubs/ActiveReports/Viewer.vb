@@ -40,28 +40,23 @@ Namespace DataDynamics.ActiveReports.Viewer
     Private Sub PaintPages(ByVal sender As Object, ByVal e As PaintEventArgs)
       Dim g = e.Graphics
       For p = 0 To mdoc.Pages.Count - 1
-        Dim state = g.Save()
-        g.TranslateTransform(0, p * PagePitch())
-        g.FillRectangle(Brushes.White, 0, 0, mdoc.PageWidth * DPI, mdoc.PageHeight * DPI)
-        g.ScaleTransform(DPI, DPI)
+        Dim y0 = p * PagePitch()
+        g.FillRectangle(Brushes.White, 0, y0, mdoc.PageWidth * DPI, mdoc.PageHeight * DPI)
         For Each it In mdoc.Pages(p).Items
-          Dim r = it.Bounds
+          Dim r As New RectangleF(it.Bounds.X * DPI, y0 + it.Bounds.Y * DPI, it.Bounds.Width * DPI, it.Bounds.Height * DPI)
           If Not it.BackColor.IsEmpty Then
             Using b As New SolidBrush(it.BackColor)
               g.FillRectangle(b, r)
             End Using
           ElseIf it.IsLine Then
-            Using pen As New Pen(Color.Black, 1 / DPI)
-              g.DrawLine(pen, r.Left, r.Top, r.Right, r.Bottom)
-            End Using
+            g.DrawLine(Pens.Black, r.Left, r.Top, r.Right, r.Bottom)
           Else
-            Using f As New Font(FontFamily.GenericSansSerif, Math.Min(r.Height * 0.55F, 0.22F), GraphicsUnit.Inch),
+            Using f As New Font(FontFamily.GenericSansSerif, Math.Min(r.Height * 0.55F, 0.22F * DPI), GraphicsUnit.Pixel),
                   sf As New StringFormat With {.Alignment = it.Alignment, .LineAlignment = StringAlignment.Center}
               g.DrawString(it.Text, f, Brushes.Black, r, sf)
             End Using
           End If
         Next
-        g.Restore(state)
       Next
     End Sub
   End Class
