@@ -44,15 +44,17 @@ Namespace Frmプリント範囲
         Dim intY As Integer = gudt項目Data(intI).mintPosY
         Dim lblName As Label = If(intI = 2, lbl年月, New Label)
         Dim lblKara As New Label With {.Text = "～", .Bounds = New Rectangle(255, intY + 3, 20, 20)}
-        lblName.Text = Replace(gudt項目Data(intI).mstrName, "*", "")
+        Dim blnShow As Boolean = gudt項目Data(intI).mintFlag = 1
+        ' A fixed store (gintIni処理店舗 not 99999) has no To box: only that store is printed.
+        Dim blnShowTo As Boolean = blnShow And gudt項目Data(intI).mintToTxtFlag = 1 And Not (intI = 1 And gintIni処理店舗 <> 99999)
+        lblName.Text = gudt項目Data(intI).mstrName
         lblName.Bounds = New Rectangle(20, intY + 3, 90, 20)
         txtFrom(intI).Bounds = New Rectangle(115, intY, 135, 23)
         txtTo(intI).Bounds = New Rectangle(280, intY, 135, 23)
-        lblName.Visible = gudt項目Data(intI).mintFlag = 1
-        txtFrom(intI).Visible = lblName.Visible
-        ' A fixed store (gintIni処理店舗 not 99999) has no To box: only that store is printed.
-        txtTo(intI).Visible = lblName.Visible And gudt項目Data(intI).mintToTxtFlag = 1 And Not (intI = 1 And gintIni処理店舗 <> 99999)
-        lblKara.Visible = txtTo(intI).Visible
+        lblName.Visible = blnShow
+        txtFrom(intI).Visible = blnShow
+        txtTo(intI).Visible = blnShowTo
+        lblKara.Visible = blnShowTo
         Controls.AddRange({lblName, txtFrom(intI), lblKara, txtTo(intI)})
       Next
 
