@@ -95,7 +95,14 @@ Namespace DataDynamics.ActiveReports
       Dim heads = Sections.OfType(Of GroupHeader).ToList
       Dim foots = Sections.OfType(Of GroupFooter).Reverse.ToList
       Dim sums = Sections.SelectMany(Function(s) s.Controls).OfType(Of TextBox).Where(Function(t) t.SummaryType = "Sum").ToList
+      Dim detail = Sections.OfType(Of Detail).First
       Dim prev As Dictionary(Of String, Object) = Nothing
+      ' Closes the groups from level k inward, innermost first, with the previous record's values.
+      Dim closeGroups = Sub(k As Integer)
+                          For j = heads.Count - 1 To k Step -1
+                            Print(foots(j), prev)
+                          Next
+                        End Sub
       Do
         Dim e As New FetchEventArgs
         RaiseEvent FetchData(Me, e)
@@ -105,20 +112,18 @@ Namespace DataDynamics.ActiveReports
         If prev IsNot Nothing Then
           k = heads.FindIndex(Function(h) Not Equals(cur(h.DataField), prev(h.DataField)))
           If k < 0 Then k = heads.Count
-          For j = heads.Count - 1 To k Step -1
-            Print(foots(j), prev)
-          Next
+          closeGroups(k)
         End If
         For j = k To heads.Count - 1
           Dim name = heads(j).Name
           sums.Where(Function(t) t.SummaryGroup = name).ToList.ForEach(Sub(t) t.mdecSum = 0)
           Print(heads(j), cur)
         Next
-        Print(Sections.OfType(Of Detail).First, cur)
+        Print(detail, cur)
         sums.ForEach(Sub(t) t.mdecSum += CDec(cur(t.DataField)))
         prev = cur
       Loop
-      If prev IsNot Nothing Then Sections.OfType(Of GroupFooter).ToList.ForEach(Sub(f) Print(f, prev))
+      If prev IsNot Nothing Then closeGroups(0)
       EndPage()
     End Sub
 
