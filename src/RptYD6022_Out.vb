@@ -108,9 +108,9 @@ Public Class RptYD6022_Out
       Me.Fields("KEY").Value = intTENPO * 10000 + intBUSYO
       Me.Fields("KEY_TENPO").Value = intATENPO
       ' Combines the receiving store and department the same way, with a factor of 100000. For
-      ' example, store 3 and department 12 give 300012. CDec makes the addition Decimal, but the
-      ' multiplication before it is still done in Integer.
-      Me.Fields("KEY_SUB").Value = intATENPO * 100000 + CDec(intABUSYO)
+      ' example, store 3 and department 12 give 300012. CDec makes the multiplication Decimal, so a
+      ' store code above 21474 does not overflow an Integer.
+      Me.Fields("KEY_SUB").Value = CDec(intATENPO) * 100000 + CDec(intABUSYO)
 
       ' 99999 in the department code marks a store-total row. The code label is hidden and a fixed
       ' caption replaces the looked-up name. Both branches must set the label's visibility,
@@ -564,7 +564,7 @@ Public Class RptYD6022_Out
               dtbTitle.Rows.Add(dtbRow)
             End If
             '商品名キー
-            If wFrm.gudt項目Data(INT_IX).mintFlag = 10 Or wFrm.gudt項目Data(INT_IX).mintFlag = 10 Then
+            If wFrm.gudt項目Data(INT_IX).mintFlag = 10 Or wFrm.gudt項目Data(INT_IX).mintFlag = 11 Then
               intJ = intJ + 1
               dtbRow = dtbTitle.NewRow()
               dtbRow.Item("POSY") = wFrm.gudt項目Data(INT_IX).mintPosY

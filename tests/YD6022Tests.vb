@@ -69,6 +69,14 @@ Public Class YD6022Tests
     Assert.Equal(12, rpt.Document.Bookmarks.Count)
     Assert.Equal("(出庫店舗：1)本店(出庫部門：10)食品(入庫店舗：2)駅前店(入庫部門：10)食品", rpt.Document.Bookmarks(0).Text)
     Assert.Equal(3, rpt.Document.Bookmarks(3).Page)
+
+    ' A receiving store code above 21474 still makes its own group.
+    gobjCommDB.fncSelect("INSERT INTO m_tenpo VALUES (30000, '物流センター');" &
+      "INSERT INTO t_idou VALUES ('2026-12-01', 1, 10, 30000, 10, 4901, 2, 240)")
+    subデータ取得処理()
+    rpt = New RptYD6022_Out
+    rpt.Run()
+    Assert.Equal({"駅前店", "郊外店", "物流センター"}, Texts(rpt, 1, "lblNameT"))
   End Sub
 
   <Fact>
