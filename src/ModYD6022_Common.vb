@@ -10,12 +10,12 @@ Public Module ModYD6022_Common
   Public gstrJAN_Name As String
 
   ''' <summary>The store's name from the store master.</summary>
-  Public Function fncColor_Nm_Get(ByVal intTenpo As Integer) As String
+  Public Function fncTenpo_Nm_Get(ByVal intTenpo As Integer) As String
     Return fncName_Get("SELECT tenpo_nm FROM m_tenpo WHERE tenpo_cd = @p0", intTenpo)
   End Function
 
   ''' <summary>The department's name from the department master.</summary>
-  Public Function fncTenpo_Nm_Get(ByVal intBusyo As Integer) As String
+  Public Function fncBusyo_Nm_Get(ByVal intBusyo As Integer) As String
     Return fncName_Get("SELECT busyo_nm FROM m_busyo WHERE busyo_cd = @p0", intBusyo)
   End Function
 

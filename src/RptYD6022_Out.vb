@@ -122,7 +122,7 @@ Public Class RptYD6022_Out
       Else
         lblBUSYOCD.Visible = True
         Me.Fields("BUSYO_CD").Value = Format(intBUSYO, "#0")
-        Me.Fields("BUSYO_NM").Value = fncTenpo_Nm_Get(intBUSYO)
+        Me.Fields("BUSYO_NM").Value = fncBusyo_Nm_Get(intBUSYO)
       End If
 
       ' 99999 in the store code marks the all-store total. The same show-or-hide rule applies to
@@ -135,15 +135,15 @@ Public Class RptYD6022_Out
       Else
         lblTenpoCD.Visible = True
         Me.Fields("TENPO_CD").Value = Format(intTENPO, "#0")
-        Me.Fields("TENPO_NM").Value = fncColor_Nm_Get(intTENPO)
+        Me.Fields("TENPO_NM").Value = fncTenpo_Nm_Get(intTENPO)
       End If
 
       Me.Fields("TENPO").Value = Format(intATENPO, "#0")
 
       Me.Fields("BUSYO").Value = Format(intABUSYO, "#0")
 
-      Me.Fields("TNAME").Value = fncColor_Nm_Get(intATENPO)
-      Me.Fields("BNAME").Value = fncTenpo_Nm_Get(intABUSYO)
+      Me.Fields("TNAME").Value = fncTenpo_Nm_Get(intATENPO)
+      Me.Fields("BNAME").Value = fncBusyo_Nm_Get(intABUSYO)
 
       ' "#0" prints the code with no separators or padding. For example, 123456 prints as
       ' "123456". CDec throws if the column is DBNull.
