@@ -29,7 +29,6 @@ Public Module ModYD6022_Main
 
   ''' <summary>The rows to print: OUT_TENPO, OUT_BUSYO, IN_TENPO, IN_BUSYO, SYOHN, KOSU, DKEI.</summary>
   Public gdtbMain As New DataTable
-  Public gdtbSub As New DataTable
   ''' <summary>1: the page number runs over the whole report.</summary>
   Public gintIniTotalPage As Integer
   ''' <summary>The store this installation prints for; 99999 is every store.</summary>

@@ -19,11 +19,6 @@ Public Class RptYD6022_Out
   Private mintDitailMax As Integer = gdtbMain.Rows.Count
   Private Row As DataRow
   Private intTENPO, intBUSYO, intATENPO, intABUSYO As Integer
-  Private strKOSU, strDkei As String
-  ''' <summary>
-  ''' intSubMax is also fixed at construction time from gdtbSub.
-  ''' </summary>
-  Private intI As Integer, intSubMax As Integer = gdtbSub.Rows.Count
 
   ''' <summary>
   ''' Runs once before fetching starts. It fills the header texts and declares the unbound fields
@@ -88,7 +83,6 @@ Public Class RptYD6022_Out
   ''' </summary>
   Private Sub RptYD6022_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles Me.FetchData
 
-    Dim intGYO As Integer = 0
     ' An empty gdtbMain has a count of 0, so the first fetch already ends the report.
     If mintI > mintDitailMax - 1 Then
       eArgs.EOF = True            '終了 
@@ -110,7 +104,7 @@ Public Class RptYD6022_Out
       ' Combines the receiving store and department the same way, with a factor of 100000. For
       ' example, store 3 and department 12 give 300012. CDec makes the multiplication Decimal, so a
       ' store code above 21474 does not overflow an Integer.
-      Me.Fields("KEY_SUB").Value = CDec(intATENPO) * 100000 + CDec(intABUSYO)
+      Me.Fields("KEY_SUB").Value = CDec(intATENPO) * 100000 + intABUSYO
 
       ' 99999 in the department code marks a store-total row. The code label is hidden and a fixed
       ' caption replaces the looked-up name. Both branches must set the label's visibility,
