@@ -34,10 +34,7 @@ Public Class YD6022Tests
   <Fact>
   Public Sub Report_PrintsEachSendingStoreAndDepartment_WithSumsAndTotals()
     gFrmプリント範囲.Show()
-    subデータ取得処理()
-    gobjCommDB.subPrintSEQ_Get()
-    Dim rpt As New RptYD6022_Out
-    rpt.Run()
+    Dim rpt = gFrmプリント範囲.fncPrint()
 
     ' Store 1 / department 10, store 1 / 20, store 1 total, store 2 / 10, store 2 total, all stores.
     Assert.Equal(6, rpt.Document.Pages.Count)
@@ -73,9 +70,7 @@ Public Class YD6022Tests
     ' A receiving store code above 21474 still makes its own group.
     gobjCommDB.fncSelect("INSERT INTO m_tenpo VALUES (30000, '物流センター');" &
       "INSERT INTO t_idou VALUES ('2026-12-01', 1, 10, 30000, 10, 4901, 2, 240)")
-    subデータ取得処理()
-    rpt = New RptYD6022_Out
-    rpt.Run()
+    rpt = gFrmプリント範囲.fncPrint()
     Assert.Equal({"駅前店", "郊外店", "物流センター"}, Texts(rpt, 1, "lblNameT"))
   End Sub
 
